@@ -1,0 +1,48 @@
+using System;
+using System.Web;
+using System.Web.UI;
+using System.Web.UI.WebControls;
+using System.Web.UI.HtmlControls;
+
+namespace JalveVex.Web.UI.WebControls.FlyTreeView.Samples.demos
+{
+	/// <summary>
+	///		Summary description for client_behaviors.
+	/// </summary>
+	public class behavior_client_behaviors : System.Web.UI.UserControl
+	{
+		protected FlyTreeView FTV;
+		protected System.Web.UI.WebControls.Button bPostBack;
+
+		/// <summary>
+		/// Left empty; it is still wired to Load in InitializeComponent.
+		/// </summary>
+		private void Page_Load(object sender, System.EventArgs e)
+		{
+			// Put user code to initialize the page here
+		}
+
+		#region Web Form Designer generated code
+		override protected void OnInit(EventArgs e)
+		{
+			//
+			// CODEGEN: This call is required by the ASP.NET Web Form Designer.
+			//
+			InitializeComponent();
+			base.OnInit(e);
+			// Set after base.OnInit. The demo host page reads the DemoTitle attribute in
+			// OnPreRender and shows it as the page title.
+			Attributes.Add("DemoTitle", "Client Behaviors");
+		}
+		
+		/// <summary>
+		///		Required method for Designer support - do not modify
+		///		the contents of this method with the code editor.
+		/// </summary>
+		private void InitializeComponent()
+		{    
+			this.Load += new System.EventHandler(this.Page_Load);
+		}
+		#endregion
+	}
+}
