@@ -62,9 +62,10 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView.Samples
 				menuItemToSelect = (HtmlControl)FindControl("demos_style_" + styleCommon.DemoName.ToLower());
 			}
 			else
-				menuItemToSelect = (HtmlControl)FindControl("demos_" + Request.QueryString["demo"] );
+				menuItemToSelect = FindControl("demos_" + Request.QueryString["demo"] ) as HtmlControl;
 
-			// No entry is highlighted when no control has that ID.
+			// No entry is highlighted when no HtmlControl has that ID; under Mono the page
+			// itself answers to its own ID, demos_program_draganddrop.
 			if( menuItemToSelect != null )
 				menuItemToSelect.Style["BACKGROUND-COLOR"] = "#cccccc";
 

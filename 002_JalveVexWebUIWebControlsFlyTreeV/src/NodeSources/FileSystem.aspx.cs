@@ -11,12 +11,13 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView.Samples.NodeSources
 		protected JalveVex.Web.UI.WebControls.FlyTreeView.FlyNodeSet FNS_FileSystem;
 
 		/// <summary>
-		/// Root of the drive that holds the system folder; a system folder on C: gives "C:\".
+		/// Root of the drive that holds the system folder; a system folder on C: gives "C:\", and
+		/// no system folder (Mono's is "") gives "/".
 		/// Subclasses may override it.
 		/// </summary>
 		virtual protected string GetInitialDir()
 		{
-			DirectoryInfo myDirInfo = new DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.System));
+			DirectoryInfo myDirInfo = new DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.System) + Path.DirectorySeparatorChar);
 			return ((FileSystemInfo)myDirInfo.Root).FullName;
 		}
 

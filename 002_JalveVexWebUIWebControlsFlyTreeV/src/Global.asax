@@ -1,0 +1,1 @@
+<%@ Application Inherits="JalveVex.Web.UI.WebControls.FlyTreeView.Samples.Global" %>

@@ -1,0 +1,1 @@
+<%@ Page Inherits="JalveVex.Web.UI.WebControls.FlyTreeView.Samples.NodeSources.FileSystem" ContentType="text/xml" AutoEventWireup="false" %><%@ Register TagPrefix="ftv" Namespace="JalveVex.Web.UI.WebControls.FlyTreeView" Assembly="FlyTreeView" %><ftv:FlyNodeSet id="FNS_FileSystem" runat="server" />

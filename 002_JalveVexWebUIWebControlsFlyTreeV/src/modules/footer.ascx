@@ -1,0 +1,2 @@
+<%@ Control Inherits="JalveVex.Web.UI.WebControls.FlyTreeView.Samples.modules.footer" AutoEventWireup="false" %>
+<hr><p>FlyTreeView demo site.</p>
