@@ -10,7 +10,7 @@
 <uc:header runat="server" />
 <uc:menu runat="server" Selected="Demos" />
 <form runat="server">
-<table><tr><td valign="top">
+<table><tr><td valign="top"><asp:PlaceHolder runat="server" EnableViewState="false">
 <b>Styles</b><ul>
 <li id="demos_style_office2003" runat="server"><a href="demos.aspx?Default=Office2003">Office 2003</a></li>
 <li id="demos_style_classic" runat="server"><a href="demos.aspx?Default=Classic">Classic</a></li>
@@ -35,7 +35,7 @@
 <li id="demos_program_client_sample1" runat="server"><a href="demos.aspx?demo=program_client_sample1">Client Model Sample</a></li>
 <li id="demos_program_checkbox" runat="server"><a href="demos.aspx?demo=program_checkbox">Check Boxes</a></li>
 <li><a href="demos.aspx?demo=program_draganddrop">Drag-and-Drop</a></li>
-</ul></td><td valign="top">
+</ul></asp:PlaceHolder></td><td valign="top">
 <h2>Demo<asp:Label id="lbDemoTitle" runat="server" /></h2>
 <asp:PlaceHolder id="demoHolder" runat="server" />
 </td></tr></table>

@@ -72,6 +72,8 @@ public class SiteTests : IClassFixture<Site>
 		{
 			Assert.Contains("<title>FlyTreeView : " + title + "</title>", page);
 			Assert.Contains("<option selected=\"selected\" value=\"" + format + "\">", page);
+			Assert.Equal(format == "Iconless" ? "" : "demos_style_" + format.ToLower(), Regex.Match(page, "id=\"(\\w+)\" style=\"BACKGROUND-COLOR").Groups[1].Value);
+			Assert.True(Regex.Matches(page, "BACKGROUND-COLOR").Count <= 1);
 			string tree = Regex.Match(page, "<div id=\"[^\"]*_FTV\"[\\s\\S]*").Value;
 			Assert.Equal(iconSet != null, tree.Contains("iconsets/" + iconSet + "/dot.gif"));
 			Assert.Equal(format == "Office2003", tree.Contains("data-k=\"Inbox\""));
@@ -175,7 +177,7 @@ public class SiteTests : IClassFixture<Site>
 		string page = site.Get("demos.aspx?demo=program_context_menu");
 		Assert.Contains("data-menu=\"ContextMenu1\"", page);
 		Assert.Matches("<div data-k=\"rename\">\\s*Rename\\s*</div>", page);
-		page = site.Post("demos.aspx?demo=program_context_menu", page, "__EVENTTARGET", "ContextMenu1", "__EVENTARGUMENT", "rename\ndocs\nreports");
+		page = site.Post("demos.aspx?demo=program_context_menu", page, "__EVENTTARGET", "ContextMenu1", "__EVENTARGUMENT", "rename\r\ndocs\r\nreports");
 		Assert.Contains("<b>MenuItemClick event occured:</b><br><b>MenuItemKey: </b> rename<br><b>Node: </b> docs/reports", page);
 		Assert.Contains("ftvX ftvSel", Site.Node(page, "docs", "reports"));
 	}

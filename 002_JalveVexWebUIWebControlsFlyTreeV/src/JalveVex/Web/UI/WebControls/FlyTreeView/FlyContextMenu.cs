@@ -77,7 +77,8 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView
 
 		void IPostBackEventHandler.RaisePostBackEvent(string eventArgument)
 		{
-			string[] parts = eventArgument.Split('\n');
+			// A browser posts the line breaks as CR LF.
+			string[] parts = eventArgument.Replace("\r", "").Split('\n');
 			string[] nodeKeyList = new string[parts.Length - 1];
 			Array.Copy(parts, 1, nodeKeyList, 0, nodeKeyList.Length);
 			if( MenuItemClick != null )
