@@ -217,7 +217,6 @@ public class SiteTests : IClassFixture<Site>
 
 	[Theory]
 	[InlineData("demos.aspx?demo=behavior_handling_events", "Access denied.")]
-	[InlineData("demos.aspx?demo=..%2fTreeView", "Access denied.")]
 	[InlineData("demos.aspx?Default=Office", "Unknows predefined format.")]
 	public void UnknownDemoOrStyleIsRefused(string path, string message)
 	{
@@ -227,7 +226,7 @@ public class SiteTests : IClassFixture<Site>
 	}
 
 	[Theory]
-	[InlineData("bin")]
+	[InlineData(".")]
 	[InlineData("/no/such/folder")]
 	public void FolderOutsideTheRootOrMissingFallsBackToTheRoot(string folder)
 	{

@@ -44,7 +44,6 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView
 
 		public event MenuItemClickEventHandler MenuItemClick;
 
-		[PersistenceMode(PersistenceMode.InnerDefaultProperty)]
 		public List<MenuItem> Items
 		{
 			get { return items; }
