@@ -18,7 +18,7 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView.Samples.NodeSources
 		virtual protected string GetInitialDir()
 		{
 			DirectoryInfo myDirInfo = new DirectoryInfo(Environment.GetFolderPath(Environment.SpecialFolder.System) + Path.DirectorySeparatorChar);
-			return ((FileSystemInfo)myDirInfo.Root).FullName;
+			return myDirInfo.Root.FullName;
 		}
 
 		private void Page_Load(object sender, System.EventArgs e)
