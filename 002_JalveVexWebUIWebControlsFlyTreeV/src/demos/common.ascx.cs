@@ -28,8 +28,7 @@ namespace JalveVex.Web.UI.WebControls.FlyTreeView.Samples.demos
 			{
 				// The "Default" query value picks the starting style. When it is absent, the
 				// DemoName getter falls back to "Office2003".
-				string demoName = (string)Request.QueryString["Default"];
-				DemoName = demoName;
+				DemoName = Request.QueryString["Default"];
 				
 				// This style loads its nodes from an XML file; the other styles keep the tree's
 				// own node source.
