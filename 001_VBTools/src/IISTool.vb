@@ -2,7 +2,6 @@ Public Class IISTool
     Public Shared Function GetWebSiteRoots() As String()
         Dim objRoot
         Dim objService
-        Dim objService2
         Dim objSites
         Dim objSite
         Dim objWebSite
@@ -19,7 +18,6 @@ Public Class IISTool
             If objSite.Class = "IIsWebServer" Then
                 objWebSite = objSite.ADSPAth & "/ROOT"
                 objSites = GetObject(objWebSite)
-                objService2 = LCase(objSites.Path)
                 resultList.Add(objSites.Path)
             End If
         Next
