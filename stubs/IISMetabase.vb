@@ -101,28 +101,19 @@ Public Class IIsObject
         End Set
     End Property
 
-    Public Property AccessRead As Boolean
-        Get
-            Return node.GetAttribute("AccessRead") = "True"
-        End Get
+    Public WriteOnly Property AccessRead As Boolean
         Set(ByVal value As Boolean)
             node.SetAttribute("AccessRead", value.ToString())
         End Set
     End Property
 
-    Public Property AccessScript As Boolean
-        Get
-            Return node.GetAttribute("AccessScript") = "True"
-        End Get
+    Public WriteOnly Property AccessScript As Boolean
         Set(ByVal value As Boolean)
             node.SetAttribute("AccessScript", value.ToString())
         End Set
     End Property
 
-    Public Property AppFriendlyName As String
-        Get
-            Return node.GetAttribute("AppFriendlyName")
-        End Get
+    Public WriteOnly Property AppFriendlyName As String
         Set(ByVal value As String)
             node.SetAttribute("AppFriendlyName", value)
         End Set
